@@ -1,0 +1,3 @@
+Public Class loading
+
+End Class
