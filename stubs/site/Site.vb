@@ -89,8 +89,7 @@ Module Site
     End Function
 
     Private Function Menu() As String
-        Return "<p><a href=""" & ListUrl("selling") & """>" & Label("selling") & "</a> <a href=""" & ListUrl("nowinner") & """>" & Label("nowinner") &
-               "</a> <a href=""" & ListUrl("winner") & """>" & Label("winner") & "</a></p>"
+        Return "<p>" & String.Join(" ", {"selling", "nowinner", "winner"}.Select(Function(list) "<a href=""" & ListUrl(list) & """>" & Label(list) & "</a>")) & "</p>"
     End Function
 
     Private Function ListUrl(ByVal list As String) As String
