@@ -313,7 +313,7 @@ Public Class Form1
 
                 WebBrowser1.Navigate("http://closeduser.auctions.yahoo.co.jp/jp/uconfig/removeclosed" & _
                                      "?action=delete" & _
-                                     "&hasWinner=1" & _
+                                     "&hasWinner=0" & _
                                      "&aidlist=" & ListView1.Items(ListView1.SelectedIndices(0)).SubItems(1).Text)
 
             End If

@@ -1,8 +1,9 @@
 ' A small working stand-in for the auction site's seller pages, which can't be had here. getitem reaches
 ' it through http_proxy: each request names the site's host, and the answer is made from a data file,
 ' one item a line: ID, list (selling, nowinner or winner: closed without or with a winning bidder),
-' title, separated by tabs. Deletions last while it runs. Sign-in is not rebuilt: with --signed-out
-' every status and delete page is a sign-in page.
+' title, separated by tabs. A deletion takes the item off the closed list that hasWinner names, and
+' lasts while it runs. Sign-in is not rebuilt: with --signed-out every status and delete page is a
+' sign-in page.
 '
 ' Usage: mono site.exe DATAFILE [--signed-out]. It listens on a free port and prints it first.
 Module Site
@@ -58,10 +59,11 @@ Module Site
 
         If path = "/jp/uconfig/removeclosed" AndAlso query.ContainsKey("aidlist") Then
             Dim id As String = query("aidlist")
-            If items.RemoveAll(Function(i) i(0) = id AndAlso i(1) <> "selling") > 0 Then
+            Dim list As String = If(query.ContainsKey("hasWinner") AndAlso query("hasWinner") = "1", "winner", "nowinner")
+            If items.RemoveAll(Function(i) i(0) = id AndAlso i(1) = list) > 0 Then
                 Return "<p>商品ID " & Encode(id) & " を削除しました。</p>" & Menu()
             End If
-            Return "<p>商品ID " & Encode(id) & " は終了した商品にありません。削除しませんでした。</p>" & Menu()
+            Return "<p>商品ID " & Encode(id) & " は" & Label(list) & "にありません。削除しませんでした。</p>" & Menu()
         End If
 
         If path.StartsWith("/jp/auction/") Then
