@@ -46,6 +46,8 @@ Module Site
             query(parts(0)) = Uri.UnescapeDataString(If(parts.Length > 1, parts(1), ""))
         Next
         Dim path As String = url.AbsolutePath
+        ' The closed list that hasWinner names, for the status and the delete page.
+        Dim closed As String = If(query.ContainsKey("hasWinner") AndAlso query("hasWinner") = "1", "winner", "nowinner")
 
         If signedOut AndAlso (path = "/jp/show/mystatus" OrElse path = "/jp/uconfig/removeclosed") Then
             Return "<h1>ログイン</h1><p>ログインしてください。</p>"
@@ -53,17 +55,16 @@ Module Site
 
         If path = "/jp/show/mystatus" Then
             If Not query.ContainsKey("select") Then Return "<h1>マイ・オークション</h1>" & Menu()
-            Dim list As String = If(query("select") = "selling", "selling", If(query.ContainsKey("hasWinner") AndAlso query("hasWinner") = "1", "winner", "nowinner"))
+            Dim list As String = If(query("select") = "selling", "selling", closed)
             Return ListPage(list, If(query.ContainsKey("apg"), CInt(query("apg")), 1))
         End If
 
         If path = "/jp/uconfig/removeclosed" AndAlso query.ContainsKey("aidlist") Then
             Dim id As String = query("aidlist")
-            Dim list As String = If(query.ContainsKey("hasWinner") AndAlso query("hasWinner") = "1", "winner", "nowinner")
-            If items.RemoveAll(Function(i) i(0) = id AndAlso i(1) = list) > 0 Then
+            If items.RemoveAll(Function(i) i(0) = id AndAlso i(1) = closed) > 0 Then
                 Return "<p>商品ID " & Encode(id) & " を削除しました。</p>" & Menu()
             End If
-            Return "<p>商品ID " & Encode(id) & " は" & Label(list) & "にありません。削除しませんでした。</p>" & Menu()
+            Return "<p>商品ID " & Encode(id) & " は" & Label(closed) & "にありません。削除しませんでした。</p>" & Menu()
         End If
 
         If path.StartsWith("/jp/auction/") Then
