@@ -60,7 +60,7 @@ Public Class Form1
         Dim itemid As String
 
         ' Only anchors whose href holds the auction path become rows. itemnum counts rows on this
-        ' page alone and drives the paging test. total_itemunum runs across all pages and numbers
+        ' page alone and drives the paging test. total_itemnum runs across all pages and numbers
         ' the rows.
         For i = 0 To WebBrowser1.Document.GetElementsByTagName("a").Count - 1
             text = WebBrowser1.Document.GetElementsByTagName("a").Item(i).InnerText
@@ -68,7 +68,7 @@ Public Class Form1
             If Not text Is Nothing Then
                 If href.Contains("auctions.yahoo.co.jp/jp/auction") Then
                     itemnum += 1
-                    total_itemunum += 1
+                    total_itemnum += 1
                     ' A numbered host such as page3 is stripped by the regex, and the unnumbered
                     ' host by the Replace below. For ".../jp/auction/x123" the ID is "x123". Any
                     ' query string or other host is left in the ID.
@@ -76,7 +76,7 @@ Public Class Form1
                     itemid = Rep.Replace(href, "")
                     itemid = itemid.Replace("http://page.auctions.yahoo.co.jp/jp/auction/", "")
                     'リスト生成
-                    Dim newItem As New ListViewItem(total_itemunum)
+                    Dim newItem As New ListViewItem(total_itemnum)
                     newItem.SubItems.Add(itemid)
                     newItem.SubItems.Add(text)
                     newItem.SubItems.Add(href)
@@ -88,7 +88,7 @@ Public Class Form1
             End If
         Next
 
-        ToolStripStatusLabel2.Text = finitem_pagenum & "ページ目読み込み完了。" & total_itemunum & "件の終了商品（落札者なし）があります。"
+        ToolStripStatusLabel2.Text = finitem_pagenum & "ページ目読み込み完了。" & total_itemnum & "件の終了商品（落札者なし）があります。"
 
         ' A page with 50 or more listing links is taken as full, so the next page is requested.
         ' mode is unchanged, so DocumentCompleted calls this method again for that page. With 50
@@ -127,14 +127,14 @@ Public Class Form1
                 If href.Contains("auctions.yahoo.co.jp/jp/auction") Then
 
                     itemnum += 1
-                    total_itemunum += 1
+                    total_itemnum += 1
 
                     Dim Rep As New System.Text.RegularExpressions.Regex("http://page[0-9]+\.auctions\.yahoo\.co\.jp/jp/auction/")
                     itemid = Rep.Replace(href, "")
                     itemid = itemid.Replace("http://page.auctions.yahoo.co.jp/jp/auction/", "")
 
                     'リスト生成
-                    Dim newItem As New ListViewItem(total_itemunum)
+                    Dim newItem As New ListViewItem(total_itemnum)
                     newItem.SubItems.Add(itemid)
                     newItem.SubItems.Add(text)
                     newItem.SubItems.Add(href)
@@ -149,7 +149,7 @@ Public Class Form1
 
         Next
 
-        ToolStripStatusLabel2.Text = finitem_pagenum & "ページ目読み込み完了。" & total_itemunum & "件の終了商品（落札者あり）があります。"
+        ToolStripStatusLabel2.Text = finitem_pagenum & "ページ目読み込み完了。" & total_itemnum & "件の終了商品（落札者あり）があります。"
 
         If itemnum >= 50 Then
             finitem_pagenum += 1
@@ -181,13 +181,13 @@ Public Class Form1
 
                 If href.Contains("auctions.yahoo.co.jp/jp/auction") Then
                     itemnum += 1
-                    total_itemunum += 1
+                    total_itemnum += 1
                     Dim Rep As New System.Text.RegularExpressions.Regex("http://page[0-9]+\.auctions\.yahoo\.co\.jp/jp/auction/")
                     itemid = Rep.Replace(href, "")
                     itemid = itemid.Replace("http://page.auctions.yahoo.co.jp/jp/auction/", "")
 
                     'リスト生成
-                    Dim newItem As New ListViewItem(total_itemunum)
+                    Dim newItem As New ListViewItem(total_itemnum)
                     newItem.SubItems.Add(itemid)
                     newItem.SubItems.Add(text)
                     newItem.SubItems.Add(href)
@@ -201,7 +201,7 @@ Public Class Form1
 
         Next
 
-        ToolStripStatusLabel2.Text = sellingitem_pagenum & "ページ目読み込み完了。" & total_itemunum & "件の出品中商品があります。"
+        ToolStripStatusLabel2.Text = sellingitem_pagenum & "ページ目読み込み完了。" & total_itemnum & "件の出品中商品があります。"
 
         If itemnum >= 50 Then
             sellingitem_pagenum += 1
@@ -230,7 +230,7 @@ Public Class Form1
 
         ' Both counters restart so row numbering and paging begin at 1 for each new read.
         finitem_pagenum = 1
-        total_itemunum = 0
+        total_itemnum = 0
 
         ToolStripStatusLabel2.Text = finitem_pagenum & "ページ目読み込み中..."
 
@@ -338,7 +338,7 @@ Public Class Form1
         listview_init()
 
         sellingitem_pagenum = 1
-        total_itemunum = 0
+        total_itemnum = 0
 
         ToolStripStatusLabel2.Text = sellingitem_pagenum & "ページ目読み込み中..."
 
@@ -460,7 +460,7 @@ Public Class Form1
         listview_init()
 
         finitem_pagenum = 1
-        total_itemunum = 0
+        total_itemnum = 0
 
         ToolStripStatusLabel2.Text = finitem_pagenum & "ページ目読み込み中..."
 

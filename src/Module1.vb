@@ -10,7 +10,7 @@ Module Module1
     Public mode As String = ""
 
     '読み込んだ商品の件数（全ページ通算）
-    Public total_itemunum As Integer
+    Public total_itemnum As Integer
 
     '終了商品の読み込み中のページ番号
     Public finitem_pagenum As Integer
