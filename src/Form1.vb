@@ -64,7 +64,7 @@ Public Class Form1
         ' the rows.
         For i = 0 To WebBrowser1.Document.GetElementsByTagName("a").Count - 1
             text = WebBrowser1.Document.GetElementsByTagName("a").Item(i).InnerText
-            href = WebBrowser1.Document.GetElementsByTagName("a").Item(i).GetAttribute("href").ToString
+            href = WebBrowser1.Document.GetElementsByTagName("a").Item(i).GetAttribute("href")
             If Not text Is Nothing Then
                 If href.Contains("auctions.yahoo.co.jp/jp/auction") Then
                     itemnum += 1
@@ -120,7 +120,7 @@ Public Class Form1
         For i = 0 To WebBrowser1.Document.GetElementsByTagName("a").Count - 1
 
             text = WebBrowser1.Document.GetElementsByTagName("a").Item(i).InnerText
-            href = WebBrowser1.Document.GetElementsByTagName("a").Item(i).GetAttribute("href").ToString
+            href = WebBrowser1.Document.GetElementsByTagName("a").Item(i).GetAttribute("href")
 
             If Not text Is Nothing Then
 
@@ -175,7 +175,7 @@ Public Class Form1
         For i = 0 To WebBrowser1.Document.GetElementsByTagName("a").Count - 1
 
             text = WebBrowser1.Document.GetElementsByTagName("a").Item(i).InnerText
-            href = WebBrowser1.Document.GetElementsByTagName("a").Item(i).GetAttribute("href").ToString
+            href = WebBrowser1.Document.GetElementsByTagName("a").Item(i).GetAttribute("href")
 
             If Not text Is Nothing Then
 
