@@ -51,7 +51,7 @@ Public Class Form1
     End Sub
 
     '終了落札商品読み込み（内部処理）
-    Private Function finitemread() As Integer
+    Private Sub finitemread()
 
         Dim i As Integer
         Dim href As String
@@ -106,10 +106,10 @@ Public Class Form1
             loading.Close()
         End If
 
-    End Function
+    End Sub
 
     '終了落札商品読み込み（内部処理）
-    Private Function finitemread2() As Integer
+    Private Sub finitemread2()
 
         Dim i As Integer
         Dim href As String
@@ -161,10 +161,10 @@ Public Class Form1
             loading.Close()
         End If
 
-    End Function
+    End Sub
 
     '出品中商品読み込み（内部処理）
-    Private Function sellingitemread() As Integer
+    Private Sub sellingitemread()
 
         Dim i As Integer
         Dim href As String
@@ -213,7 +213,7 @@ Public Class Form1
             loading.Close()
         End If
 
-    End Function
+    End Sub
 
     '終了落札商品読み込み
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
